@@ -1,0 +1,46 @@
+Imports Microsoft.Win32
+Imports QBTimer
+Imports System.Data.SQLite
+
+''' <summary>
+''' Starts the program as a user would, on a registry key and a data folder of the test's own.
+''' </summary>
+Public Module TestApp
+    Public DataFolder As String
+
+    Public Sub Reset()
+        Registry.CurrentUser.DeleteSubKeyTree("Software\QBTimer", False)
+        DataFolder = Path.Combine(Path.GetTempPath(), "qbtimer-data-" & Guid.NewGuid().ToString("N")) & "\"
+        Directory.CreateDirectory(DataFolder)
+        Registry.CurrentUser.CreateSubKey("Software\QBTimer").SetValue("appProgramDataFolder", DataFolder)
+    End Sub
+
+    Public Function Start(ui As Ui) As frmMain
+        If Registry.CurrentUser.OpenSubKey("Software\QBTimer").GetValue("currentTimerFile", "") = "" Then ui.Answer("No Timer Open")
+        Dim main = ui.Forms.frmMain
+        main.Show()
+        Return main
+    End Function
+
+    ''' <summary>File > New Timer File, answered with <paramref name="name"/>.</summary>
+    Public Sub NewTimerFile(ui As Ui, main As frmMain, name As String)
+        ui.Type("Timer Name", name)
+        ui.Answer("QBTimer")
+        main.NewTimerFileToolStripMenuItem.PerformClick()
+    End Sub
+
+    ''' <summary>File > Import QuickBooks Lists, answered with the tests' IIF file.</summary>
+    Public Sub Import(ui As Ui, main As frmMain)
+        ui.PickFile("Open", Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "lists.iif"))
+        ui.Answer("Success")
+        main.ImportQuickbooksListsToolStripMenuItem.PerformClick()
+    End Sub
+
+    Public Function Query(sql As String) As DataTable
+        Dim table As New DataTable
+        Using adapter As New SQLiteDataAdapter(sql, "Data Source=" & currentTimerFile & ";Version=3;")
+            adapter.Fill(table)
+        End Using
+        Return table
+    End Function
+End Module
