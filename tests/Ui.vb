@@ -11,6 +11,7 @@ Imports System.Threading
 Public Class Ui
     Private ReadOnly answers As New Queue(Of KeyValuePair(Of String, Action(Of Form)))
     Private ReadOnly unexpected As New List(Of String)
+    Private ReadOnly failures As New List(Of Exception)
     Private busy As Form
 
     Friend Shared ReadOnly Property Forms As QBTimer.My.MyProject.MyForms
@@ -67,7 +68,14 @@ Public Class Ui
         If answers.Count > 0 AndAlso answers.Peek().Key = top.Text Then
             Dim action As Action(Of Form) = answers.Dequeue().Value
             ' Posted, so that a dialog the answer opens is answered by later ticks.
-            top.BeginInvoke(action, top)
+            top.BeginInvoke(New Action(Sub()
+                                           Try
+                                               action(top)
+                                           Catch ex As Exception
+                                               failures.Add(ex)
+                                               top.Close()
+                                           End Try
+                                       End Sub))
         Else
             unexpected.Add(top.Text)
             top.BeginInvoke(New Action(Sub() top.DialogResult = DialogResult.Cancel))
@@ -98,6 +106,8 @@ Public Class Ui
             thread.Abort()
             Throw New TimeoutException("Dialogs left open; unexpected: " & String.Join(", ", ui.unexpected))
         End If
+        ' A failed answer comes first: the steps after it fail only for want of it.
+        failure = If(ui.failures.FirstOrDefault(), failure)
         If failure IsNot Nothing Then ExceptionDispatchInfo.Capture(failure).Throw()
         Assert.Empty(ui.unexpected)
         Assert.Empty(ui.answers.Select(Function(a) a.Key))
