@@ -264,19 +264,19 @@ Public Class frmDefaults
 
 	End Sub
 
-	Private Sub btnUseDefault_Click(sender As Object, e As EventArgs)
+	Private Sub btnUseDefault_Click(sender As Object, e As EventArgs) Handles btnUseDefault.Click
 
 		txtProgramDataDirectory.Text = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "QBTimer") & "\"
 
 	End Sub
 
-	Private Sub btnBrowse_Click(sender As Object, e As EventArgs)
+	Private Sub btnBrowse_Click(sender As Object, e As EventArgs) Handles btnBrowse.Click
 
 		Process.Start(txtProgramDataDirectory.Text)
 
 	End Sub
 
-	Private Sub btnSelect_Click_1(sender As Object, e As EventArgs)
+	Private Sub btnSelect_Click_1(sender As Object, e As EventArgs) Handles btnSelect.Click
 
 		If FolderBrowserDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
 			' A trailing backslash matches the form of the default path.

@@ -36,6 +36,14 @@ Public Module TestApp
         main.ImportQuickbooksListsToolStripMenuItem.PerformClick()
     End Sub
 
+    ''' <summary>Starts the program on a new timer file with the tests' lists imported.</summary>
+    Public Function StartWithLists(ui As Ui) As frmMain
+        Dim main = Start(ui)
+        NewTimerFile(ui, main, "Office")
+        Import(ui, main)
+        Return main
+    End Function
+
     Public Function Query(sql As String) As DataTable
         Dim table As New DataTable
         Using adapter As New SQLiteDataAdapter(sql, "Data Source=" & currentTimerFile & ";Version=3;")

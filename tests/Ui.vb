@@ -12,7 +12,7 @@ Public Class Ui
     Private ReadOnly answers As New Queue(Of KeyValuePair(Of String, Action(Of Form)))
     Private ReadOnly unexpected As New List(Of String)
     Private ReadOnly failures As New List(Of Exception)
-    Private busy As Form
+    Private ReadOnly handled As New HashSet(Of Form)
 
     Friend Shared ReadOnly Property Forms As QBTimer.My.MyProject.MyForms
         Get
@@ -63,8 +63,9 @@ Public Class Ui
 
     Private Sub Tick(sender As Object, e As EventArgs)
         Dim top As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso f.Modal)
-        If top Is Nothing OrElse top Is busy Then Exit Sub
-        busy = top
+        ' A dialog is answered once each time it is shown.
+        handled.RemoveWhere(Function(f) Not f.Visible)
+        If top Is Nothing OrElse Not handled.Add(top) Then Exit Sub
         If answers.Count > 0 AndAlso answers.Peek().Key = top.Text Then
             Dim action As Action(Of Form) = answers.Dequeue().Value
             ' Posted, so that a dialog the answer opens is answered by later ticks.
