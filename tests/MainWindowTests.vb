@@ -61,4 +61,83 @@ Public Class MainWindowTests
                End Sub)
     End Sub
 
+    <Fact>
+    Public Sub NewActivityChecksItsFieldsAndInserts()
+        TestApp.Reset()
+        Registry.CurrentUser.OpenSubKey("Software\QBTimer", True).SetValue("Filters", "CUST~NEIL|EMP~temp")
+        Ui.Run(Sub(ui)
+                   Dim main = TestApp.StartWithLists(ui)
+                   ui.Answer("New Activity", Sub(f)
+                                                 Dim act = CType(f, frmActivity)
+                                                 Assert.Equal({"--- Please Select ---", "Smith, J"}, act.cboCustomerJob.Items.Cast(Of Object)().Select(Function(i) CStr(i.Key)))
+                                                 Assert.Equal(-1, act.cboEmployee.FindStringExact("Temp Helper (Employee)"))
+                                                 act.txtDate.Text = "1/1/2000"
+                                                 act.btnToday.PerformClick()
+                                                 Assert.Equal(Date.Today, CDate(act.txtDate.Text))
+                                                 act.cboEmployee.SelectedIndex = act.cboEmployee.FindStringExact("Alice Worker (Employee)")
+                                                 act.btnOK.PerformClick()
+                                                 act.cboCustomerJob.SelectedIndex = 1
+                                                 act.cboServiceItem.SelectedIndex = act.cboServiceItem.FindStringExact("Design")
+                                                 act.cboClass.SelectedIndex = act.cboClass.FindStringExact("Consulting:Remote:Evening")
+                                                 act.txtDuration.Focus()
+                                                 act.txtDuration.Text = "90"
+                                                 act.txtNotes.Focus()
+                                                 Assert.Equal("01:30", act.txtDuration.Text)
+                                                 act.txtNotes.Text = "Planning call"
+                                                 act.btnOK.PerformClick()
+                                             End Sub)
+                   ui.Answer("Customer Job Required")
+                   main.btnNewActivity.PerformClick()
+
+                   Dim row As DataRow = Query("SELECT * FROM ACTIVITIES").Rows(0)
+                   Assert.Equal({Date.Today.ToString("yyyy-MM-dd"), "1", "1", "1", "0", "2", "5400", "Planning call", "1", "0"},
+                                {"USERDATE", "CUSTJOB ID", "SERVICE ID", "NAME ID", "VEND ID", "CLASS ID", "DURATION", "NOTE", "BILLABLE STATUS", "EXPORTED"}.Select(Function(c) row(c).ToString()))
+                   Assert.Equal({Date.Today.ToString("M/d/yyyy"), "Smith, J", "Design", "Idle 01:30"}, Texts(main.ListView1.Items(0)))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub EditActivityUpdatesTheSelectedRow()
+        TestApp.Reset()
+        Ui.Run(Sub(ui)
+                   Dim main = TestApp.StartWithLists(ui)
+                   TestApp.AddActivity(#12/1/2026#, 2, 2, 4, 600)
+                   main.btnRefresh.PerformClick()
+                   main.ListView1.Items(0).Selected = True
+                   ui.Answer("Edit Activity", Sub(f)
+                                                  Dim act = CType(f, frmActivity)
+                                                  Assert.Equal({"12/1/2026", "00:10", "O'Neil", "Support", "Internal", "Alice Worker (Employee)"},
+                                                               {act.txtDate.Text, act.txtDuration.Text, act.cboCustomerJob.Text, act.cboServiceItem.Text, act.cboClass.Text, act.cboEmployee.Text})
+                                                  act.cboEmployee.SelectedIndex = act.cboEmployee.FindStringExact("Bob Contractor (Vendor)")
+                                                  act.txtDuration.Focus()
+                                                  act.txtDuration.Text = "02:05"
+                                                  act.txtNotes.Focus()
+                                                  act.btnOK.PerformClick()
+                                              End Sub)
+                   main.btnEditActivity.PerformClick()
+
+                   Dim row As DataRow = Query("SELECT * FROM ACTIVITIES").Rows(0)
+                   Assert.Equal({"7500", "0", "1"}, {"DURATION", "NAME ID", "VEND ID"}.Select(Function(c) row(c).ToString()))
+                   Assert.Equal("Idle 02:05", main.ListView1.Items(0).SubItems(3).Text)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TimingWritesTheGrowingDuration()
+        TestApp.Reset()
+        Ui.Run(Sub(ui)
+                   Dim main = TestApp.StartWithLists(ui)
+                   TestApp.AddActivity(Date.Today, 1, 1, 1, 60)
+                   main.btnRefresh.PerformClick()
+                   main.ListView1.Items(0).Selected = True
+                   main.btnStart.PerformClick()
+                   Assert.False(main.btnNewActivity.Enabled)
+                   ui.Wait(5600)
+                   main.StartTimingToolStripMenuItem.PerformClick()
+                   Assert.Equal("&Start", main.btnStart.Text)
+                   Assert.Equal(65L, Query("SELECT DURATION FROM ACTIVITIES").Rows(0)(0))
+                   Assert.Equal("Idle 00:01 (05)", main.ListView1.Items(0).SubItems(3).Text)
+               End Sub)
+    End Sub
+
 End Class

@@ -44,6 +44,31 @@ Public Module TestApp
         Return main
     End Function
 
+    ''' <summary>Adds an activity to the open timer file as the New Activity form stores one.</summary>
+    Public Sub AddActivity(userDate As Date, custJob As Integer, item As Integer, classId As Integer, duration As Integer, Optional nameId As Integer = 1, Optional vendId As Integer = 0, Optional exported As Integer = 0)
+        Using connection As New SQLiteConnection("Data Source=" & currentTimerFile & ";Version=3;")
+            connection.Open()
+            Using command = connection.CreateCommand()
+                command.CommandText = "INSERT INTO ACTIVITIES ([CREATETIME], [USERDATE], [CUSTJOB ID], [SERVICE ID], [PAYROLL ITEM ID], [DURATION], [NAME ID], [VEND ID], [NOTE], [CLASS ID], [BILLABLE STATUS], [EXPORTED], [OLD ID]) " &
+                    "VALUES (@created, @userDate, @custJob, @item, 2, @duration, @nameId, @vendId, 'Note', @classId, 1, @exported, 0);"
+                command.Parameters.AddWithValue("@created", Date.Now.AddSeconds(Query("SELECT * FROM ACTIVITIES").Rows.Count).ToString("yyyy-MM-dd HH:mm:ss"))
+                command.Parameters.AddWithValue("@userDate", userDate.ToString("yyyy-MM-dd"))
+                command.Parameters.AddWithValue("@custJob", custJob)
+                command.Parameters.AddWithValue("@item", item)
+                command.Parameters.AddWithValue("@duration", duration)
+                command.Parameters.AddWithValue("@nameId", nameId)
+                command.Parameters.AddWithValue("@vendId", vendId)
+                command.Parameters.AddWithValue("@classId", classId)
+                command.Parameters.AddWithValue("@exported", exported)
+                command.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    Public Function Texts(item As ListViewItem) As String()
+        Return item.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text).ToArray()
+    End Function
+
     Public Function Query(sql As String) As DataTable
         Dim table As New DataTable
         Using adapter As New SQLiteDataAdapter(sql, "Data Source=" & currentTimerFile & ";Version=3;")
