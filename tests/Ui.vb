@@ -107,6 +107,7 @@ Public Class Ui
             thread.Abort()
             Throw New TimeoutException("Dialogs left open; unexpected: " & String.Join(", ", ui.unexpected))
         End If
+        If ui.unexpected.Count > 0 Then Console.WriteLine("Unexpected dialogs: " & String.Join(", ", ui.unexpected))
         ' A failed answer comes first: the steps after it fail only for want of it.
         failure = If(ui.failures.FirstOrDefault(), failure)
         If failure IsNot Nothing Then ExceptionDispatchInfo.Capture(failure).Throw()
