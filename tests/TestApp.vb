@@ -51,7 +51,7 @@ Public Module TestApp
             Using command = connection.CreateCommand()
                 command.CommandText = "INSERT INTO ACTIVITIES ([CREATETIME], [USERDATE], [CUSTJOB ID], [SERVICE ID], [PAYROLL ITEM ID], [DURATION], [NAME ID], [VEND ID], [NOTE], [CLASS ID], [BILLABLE STATUS], [EXPORTED], [OLD ID]) " &
                     "VALUES (@created, @userDate, @custJob, @item, 2, @duration, @nameId, @vendId, 'Note', @classId, 1, @exported, 0);"
-                command.Parameters.AddWithValue("@created", Date.Now.AddSeconds(Query("SELECT * FROM ACTIVITIES").Rows.Count).ToString("yyyy-MM-dd HH:mm:ss"))
+                command.Parameters.AddWithValue("@created", Date.Now.AddHours(-1).AddSeconds(Query("SELECT * FROM ACTIVITIES").Rows.Count).ToString("yyyy-MM-dd HH:mm:ss"))
                 command.Parameters.AddWithValue("@userDate", userDate.ToString("yyyy-MM-dd"))
                 command.Parameters.AddWithValue("@custJob", custJob)
                 command.Parameters.AddWithValue("@item", item)

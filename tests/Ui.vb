@@ -63,9 +63,14 @@ Public Class Ui
 
     Private Sub Tick(sender As Object, e As EventArgs)
         Dim top As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso f.Modal)
-        ' A dialog is answered once each time it is shown.
-        handled.RemoveWhere(Function(f) Not f.Visible)
         If top Is Nothing OrElse Not handled.Add(top) Then Exit Sub
+        ' A dialog is answered once each time it is shown.
+        Dim forget As EventHandler = Nothing
+        forget = Sub()
+                     handled.Remove(top)
+                     RemoveHandler top.VisibleChanged, forget
+                 End Sub
+        AddHandler top.VisibleChanged, forget
         If answers.Count > 0 AndAlso answers.Peek().Key = top.Text Then
             Dim action As Action(Of Form) = answers.Dequeue().Value
             ' Posted, so that a dialog the answer opens is answered by later ticks.
