@@ -140,4 +140,50 @@ Public Class MainWindowTests
                End Sub)
     End Sub
 
+    <Fact>
+    Public Sub RefreshListsTheUnexportedActivitiesNewestFirst()
+        TestApp.Reset()
+        Ui.Run(Sub(ui)
+                   Dim main = TestApp.StartWithLists(ui)
+                   TestApp.AddActivity(#12/1/2026#, 1, 1, 1, 60)
+                   TestApp.AddActivity(#12/2/2026#, 2, 2, 4, 120, exported:=1)
+                   TestApp.AddActivity(#12/3/2026#, 2, 1, 4, 4000)
+                   Assert.Equal(0, main.ListView1.Items.Count)
+                   main.btnRefresh.PerformClick()
+                   Assert.Equal({"12/3/2026|O'Neil|Design|Idle 01:06", "12/1/2026|Smith, J|Design|Idle 00:01"},
+                                main.ListView1.Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("|", Texts(i))))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DurationTakesMinutesOrHoursAndMinutesOnly()
+        TestApp.Reset()
+        Ui.Run(Sub(ui)
+                   Dim main = TestApp.StartWithLists(ui)
+                   ui.Answer("New Activity", Sub(f)
+                                                 Dim act = CType(f, frmActivity)
+                                                 For Each typed In {"125|02:05|7500", "10:07|10:07|36420", "1h30|1h30|36420", ":|:|36420"}
+                                                     act.txtDuration.Focus()
+                                                     act.txtDuration.Text = typed.Split("|"c)(0)
+                                                     act.txtNotes.Focus()
+                                                     Assert.Equal(typed.Substring(typed.IndexOf("|") + 1), act.txtDuration.Text & "|" & act.txtDurationSeconds.Text)
+                                                 Next
+                                                 Assert.Equal(60, act.TimespanToSeconds("00:01:59"))
+                                                 act.btnCancel.PerformClick()
+                                             End Sub)
+                   ui.Answer("Invalid Input")
+                   ui.Answer("Error")
+                   main.btnNewActivity.PerformClick()
+               End Sub)
+        Assert.Equal({"00:00", "00:59", "02:05", "100:00 (00)"}, {0, 3599, 7500, 360000}.Select(Function(seconds) QBTimerClass.ToFormattedHour(seconds, seconds = 360000)))
+    End Sub
+
+    <Fact>
+    Public Sub FiltersMatchTheirTableAndAnyPartOfTheNameIgnoringCase()
+        TestApp.Reset()
+        Registry.CurrentUser.OpenSubKey("Software\QBTimer", True).SetValue("Filters", "CUST~NEIL|broken|EMP~temp~extra")
+        Assert.Equal({True, True, False, False, False},
+                     {"CUST|O'Neil Ltd", "EMP|Temp Helper", "VEND|O'Neil", "CUST|Smith", "broken|broken"}.Select(Function(c) QBTimerClass.CheckTextAgainstFilters(c.Split("|"c)(0), c.Split("|"c)(1))))
+    End Sub
+
 End Class
