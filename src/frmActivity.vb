@@ -312,6 +312,9 @@ Public Class frmActivity
             sqlite_da = New SQLiteDataAdapter("SELECT [ID], [NAME] FROM [EMP] ORDER BY NAME;", sqlite_conn)
             sqlite_da.Fill(sqlite_dt)
             For Each dr As DataRow In sqlite_dt.Rows
+                ' Names for which CheckTextAgainstFilters returns True are left out of the list
+                ' before they are counted, so RowCount stays the index in the list.
+                If CheckTextAgainstFilters("EMP", dr("NAME")) Then Continue For
                 RowCount += 1
                 'Default Username selector
                 If Me.Text = "New Activity" Then
@@ -327,11 +330,8 @@ Public Class frmActivity
                     End If
                 End If
 
-                ' Names for which CheckTextAgainstFilters returns True are left out of the list.
-                If CheckTextAgainstFilters("EMP", dr("NAME")) = False Then
-                    ' The "E" prefix is what btnOK later uses to tell employees from vendors.
-                    cboEmployee.Items.Add(New DictionaryEntry(dr("NAME") & " (Employee)", "E" & dr("ID")))
-                End If
+                ' The "E" prefix is what btnOK later uses to tell employees from vendors.
+                cboEmployee.Items.Add(New DictionaryEntry(dr("NAME") & " (Employee)", "E" & dr("ID")))
 
             Next
             If sqlite_conn.State = ConnectionState.Open Then sqlite_conn.Close() 'Close connection
@@ -355,6 +355,7 @@ Public Class frmActivity
             sqlite_da = New SQLiteDataAdapter("SELECT [ID], [NAME] FROM [VEND] ORDER BY NAME;", sqlite_conn)
             sqlite_da.Fill(sqlite_dt)
             For Each dr As DataRow In sqlite_dt.Rows
+                If CheckTextAgainstFilters("VEND", dr("NAME")) Then Continue For
                 ' RowCount is not reset after the employee loop. Vendors follow employees in the
                 ' same list, so their indexes continue from where the employees ended.
                 RowCount += 1
@@ -369,10 +370,8 @@ Public Class frmActivity
                     End If
                 End If
 
-                If CheckTextAgainstFilters("VEND", dr("NAME")) = False Then
-                    ' The "V" prefix marks a vendor. btnOK strips it to get VEND ID.
-                    cboEmployee.Items.Add(New DictionaryEntry(dr("NAME") & " (Vendor)", "V" & dr("ID")))
-                End If
+                ' The "V" prefix marks a vendor. btnOK strips it to get VEND ID.
+                cboEmployee.Items.Add(New DictionaryEntry(dr("NAME") & " (Vendor)", "V" & dr("ID")))
 
             Next
             If sqlite_conn.State = ConnectionState.Open Then sqlite_conn.Close() 'Close connection
@@ -410,6 +409,7 @@ Public Class frmActivity
             ' placeholder.
             RowCount = 0
             For Each dr As DataRow In sqlite_dt.Rows
+                If CheckTextAgainstFilters("CUST", dr("NAME")) Then Continue For
                 RowCount += 1
                 ' New activities always start on the placeholder for this list, so the user must
                 ' choose an item.
@@ -423,9 +423,7 @@ Public Class frmActivity
                         SelectMe = RowCount
                     End If
                 End If
-                If CheckTextAgainstFilters("CUST", dr("NAME")) = False Then
-                    cboCustomerJob.Items.Add(New DictionaryEntry(dr("NAME"), dr("ID")))
-                End If
+                cboCustomerJob.Items.Add(New DictionaryEntry(dr("NAME"), dr("ID")))
             Next
             'Select the item in the cboCustomerJob combobox that appears in this record
             cboCustomerJob.SelectedIndex = SelectMe
@@ -456,6 +454,7 @@ Public Class frmActivity
             sqlite_da.Fill(sqlite_dt)
             RowCount = 0
             For Each dr As DataRow In sqlite_dt.Rows
+                If CheckTextAgainstFilters("INVITEM", dr("NAME")) Then Continue For
                 RowCount += 1
                 If CreateMode Then
                     'When creating a new activity, ignore the actual user record and fill this cboServiceItem combobox
@@ -465,9 +464,7 @@ Public Class frmActivity
                         SelectMe = RowCount
                     End If
                 End If
-                If CheckTextAgainstFilters("INVITEM", dr("NAME")) = False Then
-                    cboServiceItem.Items.Add(New DictionaryEntry(dr("NAME"), dr("ID")))
-                End If
+                cboServiceItem.Items.Add(New DictionaryEntry(dr("NAME"), dr("ID")))
             Next
             'Select the item in the cboServiceItem combobox that appears in this record
             cboServiceItem.SelectedIndex = SelectMe
@@ -501,6 +498,7 @@ Public Class frmActivity
             sqlite_da.Fill(sqlite_dt)
             RowCount = 0
             For Each dr As DataRow In sqlite_dt.Rows
+                If CheckTextAgainstFilters("CLASS", dr("NAME")) Then Continue For
                 RowCount += 1
                 If CreateMode Then
                     'When creating a new activity, ignore the actual user record and fill this cboClass combobox
@@ -510,10 +508,8 @@ Public Class frmActivity
                         SelectMe = RowCount
                     End If
                 End If
-                If CheckTextAgainstFilters("CLASS", dr("NAME")) = False Then
-                    classString = dr("NAME")
-                    cboClass.Items.Add(New DictionaryEntry(classString, dr("ID")))
-                End If
+                classString = dr("NAME")
+                cboClass.Items.Add(New DictionaryEntry(classString, dr("ID")))
             Next
             'Select the item in the cboClass combobox that appears in this record
             cboClass.SelectedIndex = SelectMe

@@ -99,14 +99,15 @@ Public Class MainWindowTests
     <Fact>
     Public Sub EditActivityUpdatesTheSelectedRow()
         TestApp.Reset()
+        Registry.CurrentUser.OpenSubKey("Software\QBTimer", True).SetValue("Filters", "CUST~neil|CLASS~consulting")
         Ui.Run(Sub(ui)
                    Dim main = TestApp.StartWithLists(ui)
-                   TestApp.AddActivity(#12/1/2026#, 2, 2, 4, 600)
+                   TestApp.AddActivity(#12/1/2026#, 1, 2, 4, 600)
                    main.btnRefresh.PerformClick()
                    main.ListView1.Items(0).Selected = True
                    ui.Answer("Edit Activity", Sub(f)
                                                   Dim act = CType(f, frmActivity)
-                                                  Assert.Equal({"12/1/2026", "00:10", "O'Neil", "Support", "Internal", "Alice Worker (Employee)"},
+                                                  Assert.Equal({"12/1/2026", "00:10", "Smith, J", "Support", "Internal", "Alice Worker (Employee)"},
                                                                {act.txtDate.Text, act.txtDuration.Text, act.cboCustomerJob.Text, act.cboServiceItem.Text, act.cboClass.Text, act.cboEmployee.Text})
                                                   act.cboEmployee.SelectedIndex = act.cboEmployee.FindStringExact("Bob Contractor (Vendor)")
                                                   act.txtDuration.Focus()
