@@ -133,7 +133,10 @@ Public Class MainWindowTests
                    main.ListView1.Items(0).Selected = True
                    main.btnStart.PerformClick()
                    Assert.False(main.btnNewActivity.Enabled)
-                   ui.Wait(5600)
+                   Dim until As Date = Date.Now.AddSeconds(20)
+                   While CLng(Query("SELECT DURATION FROM ACTIVITIES").Rows(0)(0)) = 60 AndAlso Date.Now < until
+                       ui.Wait(100)
+                   End While
                    main.StartTimingToolStripMenuItem.PerformClick()
                    Assert.Equal("&Start", main.btnStart.Text)
                    Assert.Equal(65L, Query("SELECT DURATION FROM ACTIVITIES").Rows(0)(0))
