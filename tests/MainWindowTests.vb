@@ -155,7 +155,7 @@ Public Class MainWindowTests
                    Assert.Equal(0, main.ListView1.Items.Count)
                    main.btnRefresh.PerformClick()
                    Assert.Equal({"12/3/2026|O'Neil|Design|Idle 01:06", "12/1/2026|Smith, J|Design|Idle 00:01"},
-                                main.ListView1.Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("|", Texts(i))))
+                                Rows(main.ListView1))
                End Sub)
     End Sub
 

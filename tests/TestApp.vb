@@ -69,6 +69,11 @@ Public Module TestApp
         Return item.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text).ToArray()
     End Function
 
+    ''' <summary>Each row of a list as its columns joined by "|".</summary>
+    Public Function Rows(list As ListView) As String()
+        Return list.Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("|", Texts(i))).ToArray()
+    End Function
+
     Public Function Query(sql As String) As DataTable
         Dim table As New DataTable
         Using adapter As New SQLiteDataAdapter(sql, "Data Source=" & currentTimerFile & ";Version=3;")

@@ -2,10 +2,6 @@ Imports QBTimer
 
 Public Class ViewTests
 
-    Private Shared Function Rows(list As ListView) As String()
-        Return list.Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("|", TestApp.Texts(i))).ToArray()
-    End Function
-
     <Fact>
     Public Sub LogPresetsSetTheirRangeAndTotal()
         TestApp.Reset()
