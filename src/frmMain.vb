@@ -1246,6 +1246,7 @@ Public Class frmMain
                             regKey.SetValue("currentTimerFile", appProgramDataFolder & Path.GetFileName(SelectedFile))
                             sqlite_conn.ConnectionString = "Data Source=" & currentTimerFile & ";Version=3;"
                             hasTimerFile()
+                            UpdateActivitiesList()
                             ToolStripStatusLabel1.Text = "Restore Success"
                             Me.Cursor = Cursors.Default
                             MessageBox.Show("The file " & SelectedFile & " has been restored to " & appProgramDataFolder & Path.GetFileName(SelectedFile), "Restore Success", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -1270,6 +1271,7 @@ Public Class frmMain
                 regKey.SetValue("currentTimerFile", appProgramDataFolder & Path.GetFileName(SelectedFile))
                 sqlite_conn.ConnectionString = "Data Source=" & currentTimerFile & ";Version=3;"
                 hasTimerFile()
+                UpdateActivitiesList()
                 ToolStripStatusLabel1.Text = "Restore Success"
                 Me.Cursor = Cursors.Default
                 MessageBox.Show("The file " & SelectedFile & " has been restored to " & appProgramDataFolder & Path.GetFileName(SelectedFile), "Restore Success", MessageBoxButtons.OK, MessageBoxIcon.Information)

@@ -163,6 +163,8 @@ Public Class FileMenuTests
                    ui.Answer("Backup Success")
                    main.BackupTimerFileToolStripMenuItem.PerformClick()
                    File.Copy(Path.Combine(backups, "Office.db3"), Path.Combine(backups, "Archive.db3"))
+                   TestApp.AddActivity(Date.Today, 1, 1, 1, 60)
+                   main.btnRefresh.PerformClick()
 
                    ui.PickFile("Open", Path.Combine(backups, "Archive.db3"))
                    ui.Answer("Restore Success")
@@ -170,13 +172,16 @@ Public Class FileMenuTests
                    Assert.Equal(DataFolder & "Archive.db3", currentTimerFile)
                    Assert.Equal(2, Query("SELECT * FROM CUST").Rows.Count)
                    Assert.EndsWith(" - Archive - Acme Co", main.Text)
+                   Assert.Equal(0, main.ListView1.Items.Count)
 
                    TestApp.AddActivity(Date.Today, 1, 1, 1, 60)
+                   main.btnRefresh.PerformClick()
                    ui.PickFile("Open", Path.Combine(backups, "Archive.db3"))
                    ui.Answer("Overwrite Warning", DialogResult.Yes)
                    ui.Answer("Restore Success")
                    main.RestoreTimerFileToolStripMenuItem.PerformClick()
                    Assert.Equal(0, Query("SELECT * FROM ACTIVITIES").Rows.Count)
+                   Assert.Equal(0, main.ListView1.Items.Count)
                End Sub)
     End Sub
 
