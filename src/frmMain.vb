@@ -416,6 +416,7 @@ Public Class frmMain
                 sqlite_conn.Close()
             Catch ex As Exception
                 MessageBox.Show(ex.Message, "Timer2_Tick Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                If sqlite_conn.State = ConnectionState.Open Then sqlite_conn.Close()
             End Try
         End If
 
@@ -1064,6 +1065,7 @@ Public Class frmMain
                 ToolStripStatusLabel1.Text = "IIF Import Error"
                 Me.Cursor = Cursors.Default
                 MessageBox.Show(ex.Message, "File Read/Parse Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                If sqlite_conn.State = ConnectionState.Open Then sqlite_conn.Close()
             End Try
 
 
@@ -1290,11 +1292,12 @@ Public Class frmMain
     End Sub
 
     Private Sub EditCurrentTimeActivityToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EditCurrentTimeActivityToolStripMenuItem.Click
-        btnEditActivity_Click(sender, e)
+        ' Edit and Start, like their buttons, wait for a selected row.
+        If btnEditActivity.Enabled Then btnEditActivity_Click(sender, e)
     End Sub
 
     Private Sub StartTimingToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles StartTimingToolStripMenuItem.Click
-        btnStart_Click(sender, e)
+        If btnStart.Enabled Then btnStart_Click(sender, e)
     End Sub
 
     Private Sub TimeActivityLogToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TimeActivityLogToolStripMenuItem.Click

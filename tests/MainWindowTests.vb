@@ -130,17 +130,25 @@ Public Class MainWindowTests
                    Dim main = TestApp.StartWithLists(ui)
                    TestApp.AddActivity(Date.Today, 1, 1, 1, 60)
                    main.btnRefresh.PerformClick()
+                   ' With no row selected, the menu item starts nothing.
+                   main.StartTimingToolStripMenuItem.PerformClick()
+                   Assert.Equal("&Start", main.btnStart.Text)
+                   Assert.True(main.btnNewActivity.Enabled)
                    main.ListView1.Items(0).Selected = True
                    main.btnStart.PerformClick()
                    Assert.False(main.btnNewActivity.Enabled)
-                   Dim until As Date = Date.Now.AddSeconds(20)
-                   While CLng(Query("SELECT DURATION FROM ACTIVITIES").Rows(0)(0)) = 60 AndAlso Date.Now < until
-                       ui.Wait(100)
-                   End While
+                   ui.WaitFor(Function() CLng(Query("SELECT DURATION FROM ACTIVITIES").Rows(0)(0)) <> 60)
+                   ' A write that fails is reported once, and the next one reaches the file again.
+                   TestApp.MoveTimerFileAway()
+                   ui.Answer("Timer2_Tick Error", Sub(f)
+                                                     TestApp.MoveTimerFileBack()
+                                                     f.DialogResult = DialogResult.OK
+                                                 End Sub)
+                   ui.WaitFor(Function() Not File.Exists(currentTimerFile & ".away") AndAlso CLng(Query("SELECT DURATION FROM ACTIVITIES").Rows(0)(0)) <> 65)
                    main.StartTimingToolStripMenuItem.PerformClick()
                    Assert.Equal("&Start", main.btnStart.Text)
-                   Assert.Equal(65L, Query("SELECT DURATION FROM ACTIVITIES").Rows(0)(0))
-                   Assert.Equal("Idle 00:01 (05)", main.ListView1.Items(0).SubItems(3).Text)
+                   Assert.Equal(70L, Query("SELECT DURATION FROM ACTIVITIES").Rows(0)(0))
+                   Assert.Equal("Idle 00:01 (15)", main.ListView1.Items(0).SubItems(3).Text)
                End Sub)
     End Sub
 

@@ -65,6 +65,17 @@ Public Module TestApp
         End Using
     End Sub
 
+    ''' <summary>Moves the open timer file aside, so that the program's next query opens an empty file.</summary>
+    Public Sub MoveTimerFileAway()
+        File.Move(currentTimerFile, currentTimerFile & ".away")
+    End Sub
+
+    ''' <summary>Puts the timer file back in place of the empty one.</summary>
+    Public Sub MoveTimerFileBack()
+        File.Delete(currentTimerFile)
+        File.Move(currentTimerFile & ".away", currentTimerFile)
+    End Sub
+
     Public Function Texts(item As ListViewItem) As String()
         Return item.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text).ToArray()
     End Function

@@ -61,6 +61,14 @@ Public Class Ui
         End While
     End Sub
 
+    ''' <summary>Lets the program's timers run until <paramref name="done"/> holds, for 20 seconds at most.</summary>
+    Public Sub WaitFor(done As Func(Of Boolean))
+        Dim until As Date = Date.Now.AddSeconds(20)
+        While Not done() AndAlso Date.Now < until
+            Wait(100)
+        End While
+    End Sub
+
     Private Sub Tick(sender As Object, e As EventArgs)
         Dim top As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso f.Modal)
         If top Is Nothing OrElse Not handled.Add(top) Then Exit Sub
