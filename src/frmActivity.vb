@@ -254,7 +254,7 @@ Public Class frmActivity
                 sqlite_da.Fill(sqlite_dt)
                 RowCount = 0
                 For Each dr As DataRow In sqlite_dt.Rows
-                    txtDate.Text = CDate(dr("USERDATE")).ToString("M/d/yyyy")
+                    txtDate.Text = CDate(dr("USERDATE")).ToShortDateString()
                     txtNotes.Text = dr("NOTE")
 
                     ' DURATION is held in seconds. The visible box shows it formatted and the
@@ -640,7 +640,9 @@ Public Class frmActivity
             Dim layoutRectangle2 = New Rectangle(e.Bounds.Left + leftPadding, e.Bounds.Top, e.Bounds.Width - leftPadding, e.Bounds.Height)
 
             ' Draw the string
-            e.Graphics.DrawString(lastString, e.Font, New SolidBrush(e.ForeColor), layoutRectangle2, StringFormat.GenericDefault)
+            Using textBrush As New SolidBrush(e.ForeColor)
+                e.Graphics.DrawString(lastString, e.Font, textBrush, layoutRectangle2, StringFormat.GenericDefault)
+            End Using
 
         End If
 
@@ -688,7 +690,9 @@ Public Class frmActivity
 
             Dim layoutRectangle2 = New Rectangle(e.Bounds.Left + leftPadding, e.Bounds.Top, e.Bounds.Width - leftPadding, e.Bounds.Height)
 
-            e.Graphics.DrawString(lastString, e.Font, New SolidBrush(e.ForeColor), layoutRectangle2, StringFormat.GenericDefault)
+            Using textBrush As New SolidBrush(e.ForeColor)
+                e.Graphics.DrawString(lastString, e.Font, textBrush, layoutRectangle2, StringFormat.GenericDefault)
+            End Using
 
 
         End If
@@ -737,7 +741,9 @@ Public Class frmActivity
 
             Dim layoutRectangle2 = New Rectangle(e.Bounds.Left + leftPadding, e.Bounds.Top, e.Bounds.Width - leftPadding, e.Bounds.Height)
 
-            e.Graphics.DrawString(lastString, e.Font, New SolidBrush(e.ForeColor), layoutRectangle2, StringFormat.GenericDefault)
+            Using textBrush As New SolidBrush(e.ForeColor)
+                e.Graphics.DrawString(lastString, e.Font, textBrush, layoutRectangle2, StringFormat.GenericDefault)
+            End Using
 
 
         End If
@@ -787,7 +793,9 @@ Public Class frmActivity
 
             Dim layoutRectangle2 = New Rectangle(e.Bounds.Left + leftPadding, e.Bounds.Top, e.Bounds.Width - leftPadding, e.Bounds.Height)
 
-            e.Graphics.DrawString(lastString, e.Font, New SolidBrush(e.ForeColor), layoutRectangle2, StringFormat.GenericDefault)
+            Using textBrush As New SolidBrush(e.ForeColor)
+                e.Graphics.DrawString(lastString, e.Font, textBrush, layoutRectangle2, StringFormat.GenericDefault)
+            End Using
 
 
         End If

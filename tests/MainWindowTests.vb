@@ -101,13 +101,15 @@ Public Class MainWindowTests
         TestApp.Reset()
         Registry.CurrentUser.OpenSubKey("Software\QBTimer", True).SetValue("Filters", "CUST~neil|CLASS~consulting")
         Ui.Run(Sub(ui)
+                   ' A day-first culture keeps the date the row holds.
+                   Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
                    Dim main = TestApp.StartWithLists(ui)
                    TestApp.AddActivity(#12/1/2026#, 1, 2, 4, 600)
                    main.btnRefresh.PerformClick()
                    main.ListView1.Items(0).Selected = True
                    ui.Answer("Edit Activity", Sub(f)
                                                   Dim act = CType(f, frmActivity)
-                                                  Assert.Equal({"12/1/2026", "00:10", "Smith, J", "Support", "Internal", "Alice Worker (Employee)"},
+                                                  Assert.Equal({"01/12/2026", "00:10", "Smith, J", "Support", "Internal", "Alice Worker (Employee)"},
                                                                {act.txtDate.Text, act.txtDuration.Text, act.cboCustomerJob.Text, act.cboServiceItem.Text, act.cboClass.Text, act.cboEmployee.Text})
                                                   act.cboEmployee.SelectedIndex = act.cboEmployee.FindStringExact("Bob Contractor (Vendor)")
                                                   act.txtDuration.Focus()
@@ -118,7 +120,7 @@ Public Class MainWindowTests
                    main.btnEditActivity.PerformClick()
 
                    Dim row As DataRow = Query("SELECT * FROM ACTIVITIES").Rows(0)
-                   Assert.Equal({"7500", "0", "1"}, {"DURATION", "NAME ID", "VEND ID"}.Select(Function(c) row(c).ToString()))
+                   Assert.Equal({"2026-12-01", "7500", "0", "1"}, {"USERDATE", "DURATION", "NAME ID", "VEND ID"}.Select(Function(c) row(c).ToString()))
                    Assert.Equal("Idle 02:05", main.ListView1.Items(0).SubItems(3).Text)
                End Sub)
     End Sub
