@@ -105,6 +105,7 @@ Public Class frmCustomer
         Catch ex As Exception
             Me.Cursor = Cursors.Default
             MessageBox.Show(ex.Message, "Use Activity Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            If sqlite_conn.State = ConnectionState.Open Then sqlite_conn.Close()
         End Try
         Me.Cursor = Cursors.Default
     End Sub
@@ -379,51 +380,51 @@ Public Class frmCustomer
         Me.txtMI.SelectAll()
     End Sub
 
-    Private Sub txtLastName_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMI.GotFocus
+    Private Sub txtLastName_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtLastName.GotFocus
         Me.txtLastName.SelectAll()
     End Sub
 
-    Private Sub txtEmail_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMI.GotFocus
+    Private Sub txtEmail_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtEmail.GotFocus
         Me.txtEmail.SelectAll()
     End Sub
 
-    Private Sub txtBaddr1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtBaddr1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtBaddr1.GotFocus
         Me.txtBaddr1.SelectAll()
     End Sub
 
-    Private Sub txtBaddr2_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtBaddr1.GotFocus
+    Private Sub txtBaddr2_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtBaddr2.GotFocus
         Me.txtBaddr2.SelectAll()
     End Sub
 
-    Private Sub txtBaddr3_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtBaddr1.GotFocus
+    Private Sub txtBaddr3_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtBaddr3.GotFocus
         Me.txtBaddr3.SelectAll()
     End Sub
 
-    Private Sub txtBaddr4_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtBaddr1.GotFocus
+    Private Sub txtBaddr4_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtBaddr4.GotFocus
         Me.txtBaddr4.SelectAll()
     End Sub
 
-    Private Sub txtBaddr5_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtBaddr1.GotFocus
+    Private Sub txtBaddr5_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtBaddr5.GotFocus
         Me.txtBaddr5.SelectAll()
     End Sub
 
-    Private Sub txtSaddr1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtSaddr1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSaddr1.GotFocus
         txtSaddr1.SelectAll()
     End Sub
 
-    Private Sub txtSaddr2_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSaddr1.GotFocus
+    Private Sub txtSaddr2_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSaddr2.GotFocus
         txtSaddr2.SelectAll()
     End Sub
 
-    Private Sub txtSaddr3_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSaddr1.GotFocus
+    Private Sub txtSaddr3_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSaddr3.GotFocus
         txtSaddr3.SelectAll()
     End Sub
 
-    Private Sub txtSaddr4_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSaddr1.GotFocus
+    Private Sub txtSaddr4_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSaddr4.GotFocus
         txtSaddr4.SelectAll()
     End Sub
 
-    Private Sub txtSaddr5_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSaddr1.GotFocus
+    Private Sub txtSaddr5_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSaddr5.GotFocus
         txtSaddr5.SelectAll()
     End Sub
 
@@ -435,7 +436,7 @@ Public Class frmCustomer
         Me.txtPhone1.SelectAll()
     End Sub
 
-    Private Sub txtPhone2_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPhone1.GotFocus
+    Private Sub txtPhone2_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPhone2.GotFocus
         Me.txtPhone2.SelectAll()
     End Sub
 

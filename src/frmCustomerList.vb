@@ -169,6 +169,8 @@ Public Class frmCustomerList
                 Catch ex As Exception
                     Me.Cursor = Cursors.Default
                     MessageBox.Show(ex.Message, "Delete Customer Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    If sqlite_conn.State = ConnectionState.Open Then sqlite_conn.Close()
+                    Exit Sub
                 End Try
 
                 'Clean up database (failsafe close)
