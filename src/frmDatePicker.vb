@@ -158,7 +158,7 @@ Public Class frmDatePicker
         Catch ex As Exception
             ' A failed section is reported and the export goes on with whatever text was built so
             ' far. The wait cursor is put back because more queries follow. The same pattern
-            ' repeats in every section.
+            ' repeats in every section but TIMEACT, whose failure ends the export.
             Me.Cursor = Cursors.Default
             MessageBox.Show("ExportTimeActivities Get CUST ID's: " & ex.Message, "Database Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Me.Cursor = Cursors.WaitCursor
@@ -448,6 +448,8 @@ Public Class frmDatePicker
         strProjs = ""
         ' This counts rows already flagged EXPORTED=1; only selected mode can return such rows.
         Dim intExportedCheck As Integer = 0
+        ' The highest ID written, so that rows added later are not flagged exported.
+        Dim lngLastID As Long = 0
         Dim strTEMPDATE, strTEMPNOTE, strTEMPDURATION, strTEMPBILLIABLE, strTEMPExported As String
         strTEMPDATE = ""
         strTEMPNOTE = ""
@@ -472,7 +474,7 @@ Public Class frmDatePicker
             sqlite_conn.Open()
             sqlite_cmd = sqlite_conn.CreateCommand
             sqlite_cmd.CommandType = CommandType.Text
-            sqlite_da = New SQLiteDataAdapter("SELECT USERDATE, NOTE, DURATION, [BILLABLE STATUS], EXPORTED, [CUSTJOB ID], [SERVICE ID], [NAME ID], [VEND ID], [CLASS ID] FROM ACTIVITIES WHERE " & strExportWHERE & ";", sqlite_conn)
+            sqlite_da = New SQLiteDataAdapter("SELECT ID, USERDATE, NOTE, DURATION, [BILLABLE STATUS], EXPORTED, [CUSTJOB ID], [SERVICE ID], [NAME ID], [VEND ID], [CLASS ID] FROM ACTIVITIES WHERE " & strExportWHERE & ";", sqlite_conn)
             sqlite_da.Fill(sqlite_dt)
             strTimeact = strTimeact & "!TIMEACT" & vbTab & "DATE" & vbTab & "JOB" & vbTab & "EMP" & vbTab & "ITEM" & vbTab & "PITEM" & vbTab & "DURATION" & vbTab & "PROJ" & vbTab & "NOTE" & vbTab & "XFERTOPAYROLL" & vbTab & "BILLINGSTATUS" & vbCrLf
 
@@ -482,6 +484,13 @@ Public Class frmDatePicker
                 If sqlite_row.Item("EXPORTED") = 1 Then
                     intExportedCheck = intExportedCheck + 1
                 End If
+                If sqlite_row.Item("ID") > lngLastID Then lngLastID = sqlite_row.Item("ID")
+
+                ' A name that this row does not have stays empty.
+                strCustName = ""
+                strEmpName = ""
+                strSvcName = ""
+                strClassName = ""
 
                 strTEMPDATE = sqlite_row.Item("USERDATE")
                 strTEMPNOTE = sqlite_row.Item("NOTE")
@@ -645,6 +654,9 @@ Public Class frmDatePicker
             MessageBox.Show("ExportTimeActivities TIMEACT:  " & ex.Message, "Database Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Me.Cursor = Cursors.WaitCursor
             If sqlite_conn.State = ConnectionState.Open Then sqlite_conn.Close()
+            ' Without all its activities no file is written.
+            Me.Cursor = Cursors.Default
+            Exit Sub
         End Try
         sqlite_dt.Clear()
 
@@ -744,7 +756,7 @@ Public Class frmDatePicker
             sqlite_cmd.CommandType = CommandType.Text
             ' This picks classes used directly by an activity (by ID) or named as an ancestor path
             ' (by name). A class matched both ways is still one row.
-            sqlite_da = New SQLiteDataAdapter("SELECT * FROM [CLASS] WHERE " & strTempClassID & " OR " & strClassesWHERE & ";", sqlite_conn)
+            sqlite_da = New SQLiteDataAdapter("SELECT * FROM [CLASS] WHERE " & strTempClassID & If(strClassesWHERE = "", "", " OR " & strClassesWHERE) & ";", sqlite_conn)
             For k = 0 To lstClassNames.Count - 1
                 ' The parameters must be on the SelectCommand before Fill runs; the adapter only
                 ' sends the names bound here.
@@ -851,12 +863,13 @@ Public Class frmDatePicker
                                         sqlite_conn.Open()
                                         sqlite_cmd = sqlite_conn.CreateCommand
                                         sqlite_cmd.CommandType = CommandType.Text
-                                        ' This UPDATE runs the same filter again rather than using
-                                        ' a saved list of IDs. In date mode it marks every
-                                        ' unexported activity through the chosen date that exists
-                                        ' now, not only the rows read above. In selected mode it
-                                        ' marks the chosen IDs that have a duration above zero.
-                                        sqlite_cmd.CommandText = "UPDATE ACTIVITIES SET EXPORTED=1 WHERE " & strExportWHERE & ";"
+                                        ' This UPDATE runs the same filter again, up to the highest
+                                        ' ID written, so activities added since are left out. In
+                                        ' date mode it marks the unexported activities through the
+                                        ' chosen date. In selected mode it marks the chosen IDs
+                                        ' that have a duration above zero.
+                                        sqlite_cmd.CommandText = "UPDATE ACTIVITIES SET EXPORTED=1 WHERE " & strExportWHERE & " AND ACTIVITIES.ID<=@lastID;"
+                                        sqlite_cmd.Parameters.AddWithValue("@lastID", lngLastID)
                                         sqlite_cmd.ExecuteNonQuery()
                                         sqlite_conn.Close()
                                         Me.Cursor = Cursors.Default
@@ -865,6 +878,7 @@ Public Class frmDatePicker
                                     Catch ex As Exception
                                         Me.Cursor = Cursors.Default
                                         MessageBox.Show(ex.Message, "Database Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                        If sqlite_conn.State = ConnectionState.Open Then sqlite_conn.Close()
                                     End Try
                                 Case Windows.Forms.DialogResult.No
                                     'Do nothing
@@ -893,8 +907,9 @@ Public Class frmDatePicker
                                 sqlite_cmd = sqlite_conn.CreateCommand
                                 sqlite_cmd.CommandType = CommandType.Text
                                 ' This is the same filter run again as in the overwrite branch, so
-                                ' the rows marked are the ones that match when the UPDATE runs.
-                                sqlite_cmd.CommandText = "UPDATE ACTIVITIES Set EXPORTED=1 WHERE " & strExportWHERE & ";"
+                                ' no activity added since the file was written is marked.
+                                sqlite_cmd.CommandText = "UPDATE ACTIVITIES Set EXPORTED=1 WHERE " & strExportWHERE & " AND ACTIVITIES.ID<=@lastID;"
+                                sqlite_cmd.Parameters.AddWithValue("@lastID", lngLastID)
                                 sqlite_cmd.ExecuteNonQuery()
                                 sqlite_conn.Close()
                                 Me.Cursor = Cursors.Default
@@ -903,6 +918,7 @@ Public Class frmDatePicker
                             Catch ex As Exception
                                 Me.Cursor = Cursors.Default
                                 MessageBox.Show(ex.Message, "Database Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                If sqlite_conn.State = ConnectionState.Open Then sqlite_conn.Close()
                             End Try
                         Case Windows.Forms.DialogResult.No
                             'Do nothing
