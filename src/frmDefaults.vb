@@ -59,7 +59,6 @@ Public Class frmDefaults
 
 		GlobalVariables.appProgramDataFolder = txtProgramDataDirectory.Text
 		regKey.SetValue("appProgramDataFolder", txtProgramDataDirectory.Text)
-		Me.Close()
 
 		regKey.SetValue("ExcludeTIMERHDR", chkExcludeTIMERHDR.Checked)
 		regKey.SetValue("ExcludeCUST", chkExcludeCUST.Checked)
@@ -70,6 +69,7 @@ Public Class frmDefaults
 		regKey.SetValue("ExcludeTIMEACT", chkExcludeTIMEACT.Checked)
 
 		UpdateFiltersListAndSave()
+		Me.Close()
 
 	End Sub
 
@@ -205,6 +205,7 @@ Public Class frmDefaults
 		Catch ex As Exception
 			Me.Cursor = Cursors.Default
 			MessageBox.Show("TABLE EMP: " & ex.Message, "Database Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+			If sqlite_conn.State = ConnectionState.Open Then sqlite_conn.Close()
 		End Try
 
 		' Cleared outside the Try so rows from a failed employee fill never reach the vendor pass.

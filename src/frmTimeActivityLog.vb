@@ -224,6 +224,7 @@ Public Class frmTimeActivityLog
                     Catch ex As Exception
                         Me.Cursor = Cursors.Default
                         MessageBox.Show(ex.Message, "Delete Activities Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        If sqlite_conn.State = ConnectionState.Open Then sqlite_conn.Close()
                     End Try
 
                 Next
@@ -363,6 +364,8 @@ Public Class frmTimeActivityLog
                 Catch ex As Exception
                     Me.Cursor = Cursors.Default
                     MessageBox.Show(ex.Message, "Use Activity Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    If sqlite_conn.State = ConnectionState.Open Then sqlite_conn.Close()
+                    Exit Sub
                 End Try
 
                 Me.Cursor = Cursors.Default
