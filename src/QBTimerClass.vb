@@ -34,7 +34,7 @@ Public Class QBTimerClass
             Return 0
         End If
     End Function
-    Public Shared Function IntToYN(theInt As VariantType) As String
+    Public Shared Function IntToYN(theInt As Integer) As String
         ' Any nonzero value maps to "Y".
         If theInt = 0 Then
             Return "N"

@@ -102,7 +102,7 @@ Public Class frmActivity
             ' PAYROLL ITEM ID and OLD ID are fixed values written into the SQL, not taken from the
             ' form. CREATETIME is written only here, so editing a record later keeps its first
             ' creation time.
-            Dim sqlStatement As Object = "INSERT INTO ACTIVITIES ([CREATETIME], [USERDATE], [CUSTJOB ID], [SERVICE ID], [PAYROLL ITEM ID], [DURATION], [NAME ID], [VEND ID], [NOTE], [CLASS ID], [BILLABLE STATUS], [EXPORTED], [OLD ID]) " &
+            Dim sqlStatement As String = "INSERT INTO ACTIVITIES ([CREATETIME], [USERDATE], [CUSTJOB ID], [SERVICE ID], [PAYROLL ITEM ID], [DURATION], [NAME ID], [VEND ID], [NOTE], [CLASS ID], [BILLABLE STATUS], [EXPORTED], [OLD ID]) " &
                                         "VALUES (@CREATETIME, @USERDATE, @CUSTJOBID, @SERVICEID, 2, @DURATION, @NAMEID, @VENDID, @NOTE, @CLASSID, @BILLABLE, @EXPORTED, 0);"
             Try
                 sqlite_conn.Open() 'Open connection
@@ -140,7 +140,7 @@ Public Class frmActivity
         Else 'else if we are editing an activity
             ' This statement does not touch CREATETIME and OLD ID, so they keep the values written
             ' at insert.
-            Dim sqlStatement As Object = "UPDATE ACTIVITIES SET [USERDATE]=@USERDATE, " &
+            Dim sqlStatement As String = "UPDATE ACTIVITIES SET [USERDATE]=@USERDATE, " &
                                                                  "[CUSTJOB ID]=@CUSTJOBID, " &
                                                                  "[SERVICE ID]=@SERVICEID, " &
                                                                  "[PAYROLL ITEM ID]=2, " &
