@@ -530,7 +530,7 @@ Public Class frmActivity
 
     Private Sub txtDate_LostFocus(sender As Object, e As EventArgs) Handles txtDate.LostFocus
         If IsDate(txtDate.Text) = False Then
-            Select Case MessageBox.Show("Please enter a valid date." & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "Would you like to set the date to today?", "Invalid Date", MessageBoxButtons.YesNo)
+            Select Case MessageBox.Show("Please enter a valid date." & vbCrLf & vbCrLf & "Would you like to set the date to today?", "Invalid Date", MessageBoxButtons.YesNo)
                 Case DialogResult.Yes
                     txtDate.Text = DateTime.Today
                 Case DialogResult.No
@@ -565,7 +565,7 @@ Public Class frmActivity
             Else
                 ' Text with other characters is rejected here and the seconds box keeps its
                 ' previous value.
-                MessageBox.Show("Only numbers and the : character are allowed in this field." & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "You can enter numeric minutes, such as 90, 120, etc, or you can enter in the format of 00:00, where the first 00 are the number of hours and the second 00 are the number of minutes. For example: 01:30 is 1 hour and 30 minutes. 00:15 is 15 minutes.", "Invalid Input", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                MessageBox.Show("Only numbers and the : character are allowed in this field." & vbCrLf & vbCrLf & "You can enter numeric minutes, such as 90, 120, etc, or you can enter in the format of 00:00, where the first 00 are the number of hours and the second 00 are the number of minutes. For example: 01:30 is 1 hour and 30 minutes. 00:15 is 15 minutes.", "Invalid Input", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
         Catch ex As Exception
             ' Catches input such as ":" or "1:", where an empty part fails to convert.
@@ -637,11 +637,11 @@ Public Class frmActivity
             Dim leftPadding As Integer = heirarchyLevel * 20
 
             ' The width shrinks by the same padding, so the text stays inside the item bounds.
-            Dim layoutRectangle2 = New Rectangle(e.Bounds.Left + leftPadding, e.Bounds.Top, e.Bounds.Width - leftPadding, e.Bounds.Height)
+            Dim layoutRectangle = New Rectangle(e.Bounds.Left + leftPadding, e.Bounds.Top, e.Bounds.Width - leftPadding, e.Bounds.Height)
 
             ' Draw the string
             Using textBrush As New SolidBrush(e.ForeColor)
-                e.Graphics.DrawString(lastString, e.Font, textBrush, layoutRectangle2, StringFormat.GenericDefault)
+                e.Graphics.DrawString(lastString, e.Font, textBrush, layoutRectangle, StringFormat.GenericDefault)
             End Using
 
         End If
@@ -688,10 +688,10 @@ Public Class frmActivity
 
             Dim leftPadding As Integer = heirarchyLevel * 20
 
-            Dim layoutRectangle2 = New Rectangle(e.Bounds.Left + leftPadding, e.Bounds.Top, e.Bounds.Width - leftPadding, e.Bounds.Height)
+            Dim layoutRectangle = New Rectangle(e.Bounds.Left + leftPadding, e.Bounds.Top, e.Bounds.Width - leftPadding, e.Bounds.Height)
 
             Using textBrush As New SolidBrush(e.ForeColor)
-                e.Graphics.DrawString(lastString, e.Font, textBrush, layoutRectangle2, StringFormat.GenericDefault)
+                e.Graphics.DrawString(lastString, e.Font, textBrush, layoutRectangle, StringFormat.GenericDefault)
             End Using
 
 
@@ -739,10 +739,10 @@ Public Class frmActivity
 
             Dim leftPadding As Integer = heirarchyLevel * 20
 
-            Dim layoutRectangle2 = New Rectangle(e.Bounds.Left + leftPadding, e.Bounds.Top, e.Bounds.Width - leftPadding, e.Bounds.Height)
+            Dim layoutRectangle = New Rectangle(e.Bounds.Left + leftPadding, e.Bounds.Top, e.Bounds.Width - leftPadding, e.Bounds.Height)
 
             Using textBrush As New SolidBrush(e.ForeColor)
-                e.Graphics.DrawString(lastString, e.Font, textBrush, layoutRectangle2, StringFormat.GenericDefault)
+                e.Graphics.DrawString(lastString, e.Font, textBrush, layoutRectangle, StringFormat.GenericDefault)
             End Using
 
 
@@ -791,10 +791,10 @@ Public Class frmActivity
 
             Dim leftPadding As Integer = heirarchyLevel * 20
 
-            Dim layoutRectangle2 = New Rectangle(e.Bounds.Left + leftPadding, e.Bounds.Top, e.Bounds.Width - leftPadding, e.Bounds.Height)
+            Dim layoutRectangle = New Rectangle(e.Bounds.Left + leftPadding, e.Bounds.Top, e.Bounds.Width - leftPadding, e.Bounds.Height)
 
             Using textBrush As New SolidBrush(e.ForeColor)
-                e.Graphics.DrawString(lastString, e.Font, textBrush, layoutRectangle2, StringFormat.GenericDefault)
+                e.Graphics.DrawString(lastString, e.Font, textBrush, layoutRectangle, StringFormat.GenericDefault)
             End Using
 
 
