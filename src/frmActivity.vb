@@ -264,9 +264,6 @@ Public Class frmActivity
 
                     chkExported.Checked = dr("EXPORTED")
 
-                    Dim activityNameID As Integer = dr("NAME ID")
-                    Dim activityVendID As Integer = dr("VEND ID")
-
                     ' Only a stored 1 counts as billable. Any other value leaves the box
                     ' unchecked.
                     If dr("BILLABLE STATUS") = 1 Then
@@ -606,8 +603,6 @@ Public Class frmActivity
         If e.Index >= 0 Then
 
             ' Obtain the item that needs to be drawn
-            Dim itemName As String = cboClass.Items(e.Index).ToString
-            Dim itemID As String = cboClass.Items(e.Index).Value.ToString
             Dim itemFormattedName As String = cboClass.Items(e.Index).Key.ToString()
 
             Dim heirarchyLevel As Integer = 0
@@ -659,8 +654,6 @@ Public Class frmActivity
 
         If e.Index >= 0 Then
 
-            Dim itemName As String = cboCustomerJob.Items(e.Index).ToString
-            Dim itemID As String = cboCustomerJob.Items(e.Index).Value.ToString
             Dim itemFormattedName As String = cboCustomerJob.Items(e.Index).Key.ToString()
 
             Dim heirarchyLevel As Integer = 0
@@ -710,8 +703,6 @@ Public Class frmActivity
 
         If e.Index >= 0 Then
 
-            Dim itemName As String = cboServiceItem.Items(e.Index).ToString
-            Dim itemID As String = cboServiceItem.Items(e.Index).Value.ToString
             Dim itemFormattedName As String = cboServiceItem.Items(e.Index).Key.ToString()
 
             Dim heirarchyLevel As Integer = 0
@@ -762,8 +753,6 @@ Public Class frmActivity
 
         If e.Index >= 0 Then
 
-            Dim itemName As String = cboEmployee.Items(e.Index).ToString
-            Dim itemID As String = cboEmployee.Items(e.Index).Value.ToString
             Dim itemFormattedName As String = cboEmployee.Items(e.Index).Key.ToString()
 
             Dim heirarchyLevel As Integer = 0

@@ -15,15 +15,7 @@ Public Class frmCustomerList
     Dim regKey As Microsoft.Win32.RegistryKey
 
     Public Sub RefreshList()
-        Dim rowNum As Integer = 0
-        Dim x As Integer
-        Dim y As Integer
-        Dim z As Integer
-
         Dim columnWidth As Integer = 0
-        Dim totalWidth As Integer = 0
-        Dim maxWidth As Integer = 0
-        Dim avgWidth As Integer = 0
         Dim columns As Integer = 1
 
         Me.Cursor = Cursors.WaitCursor
@@ -140,12 +132,10 @@ Public Class frmCustomerList
     End Sub
 
     Private Sub btnDelete_Click(sender As Object, e As EventArgs) Handles btnDelete.Click
-        Dim selectionCount As Integer = 0
         Dim response As DialogResult
 
         sqlite_conn.ConnectionString = "Data Source=" & GlobalVariables.currentTimerFile & ";Version=3;"
         If ListView1.SelectedItems.Count > 0 Then
-            selectionCount = ListView1.SelectedItems.Count
             response = MessageBox.Show("Are you sure you want to delete the selected customer?", "Confirm Deletion", MessageBoxButtons.YesNo)
             If response = System.Windows.Forms.DialogResult.Yes Then
                 'delete

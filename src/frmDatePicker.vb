@@ -201,7 +201,6 @@ Public Class frmDatePicker
             sqlite_cmd.CommandType = CommandType.Text
             sqlite_da = New SQLiteDataAdapter("SELECT DISTINCT [NAME ID] FROM ACTIVITIES WHERE " & strExportWHERE & ";", sqlite_conn)
             sqlite_da.Fill(sqlite_dt)
-            Dim intRecCount As Integer = sqlite_dt.Rows.Count
             For Each sqlite_row As DataRow In sqlite_dt.Rows
                 ' Name IDs of zero or less are left out, so this list can be empty. The EMP
                 ' section below is skipped when it is.
@@ -233,7 +232,6 @@ Public Class frmDatePicker
             sqlite_cmd.CommandType = CommandType.Text
             sqlite_da = New SQLiteDataAdapter("SELECT DISTINCT [VEND ID] FROM ACTIVITIES WHERE " & strExportWHERE & ";", sqlite_conn)
             sqlite_da.Fill(sqlite_dt)
-            Dim intRecCount As Integer = sqlite_dt.Rows.Count
             For Each sqlite_row As DataRow In sqlite_dt.Rows
                 ' Vendor IDs of zero or less are left out. boolVendActivities is set only when at
                 ' least one vendor ID is above zero; it adds the import warning shown after

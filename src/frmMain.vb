@@ -749,7 +749,6 @@ Public Class frmMain
             sqlite_cmd.CommandType = CommandType.Text
             sqlCommand = "SELECT COUNT(*) AS THECOUNT FROM ACTIVITIES;"
             sqlite_da = New SQLiteDataAdapter(sqlCommand, sqlite_conn)
-            sqlite_da = New SQLiteDataAdapter(sqlCommand, sqlite_conn)
             sqlite_da.Fill(sqlite_dt)
             For Each rowDatum As DataRow In sqlite_dt.Rows
                 activitiesCount = rowDatum("THECOUNT")

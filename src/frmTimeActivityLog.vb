@@ -480,8 +480,6 @@ Public Class frmTimeActivityLog
                 dpTo.Value = Date.Today
                 RefreshList()
             Case "This Week"
-                Dim x As Integer
-                x = Date.Today.DayOfWeek
                 ' This is a rolling week from today through six days later, not a calendar week.
                 ' The added second is lost when ToShortDateString drops the time, and the CDate
                 ' round trip leaves midnight.
@@ -515,8 +513,6 @@ Public Class frmTimeActivityLog
                 dpTo.Value = Date.Today.AddDays(-1).ToShortDateString
                 RefreshList()
             Case "Last Week"
-                Dim x As Integer
-                x = Date.Today.DayOfWeek
                 ' These are the seven days ending yesterday, not the previous calendar week.
                 dStartDate = CDate(Date.Today.AddDays(-7).ToShortDateString)
                 dEndDate = CDate(Date.Today.AddDays(-1).AddSeconds(1).ToShortDateString)
@@ -565,11 +561,9 @@ Public Class frmTimeActivityLog
 
     Private Sub btnExport_Click(sender As Object, e As EventArgs) Handles btnExport.Click
         Dim indexSelected As Integer
-        Dim selectionCount As Integer
         Dim exportString As String
 
         If ListView1.SelectedItems.Count > 0 Then
-            selectionCount = ListView1.SelectedItems.Count
             exportString = ""
             For indexSelected = 0 To ListView1.SelectedItems.Count - 1
                 ' IDs are joined with a trailing pipe, so rows 12 and 7 give "12|7|".
